@@ -41,13 +41,14 @@ End Class
 ''' <summary>
 ''' Answers the modal dialogs that open while it lives, as a person would, from a timer on the UI
 ''' thread: a message box is read into Texts and closed with Answer; a file dialog gets FileName
-''' typed and its accept button pressed; any other dialog goes to OnOther.
+''' typed and its accept button pressed; any other dialog goes to OnOther. Message boxes take the
+''' queued answers in turn, then OK.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
 
     Public ReadOnly Texts As New List(Of String)
-    Public Answer As DialogResult = DialogResult.OK
+    Public ReadOnly Answers As New Queue(Of DialogResult)
     Public FileName As String
     Public OnOther As Action(Of Form)
     Private WithEvents timer As New Timer With {.Interval = 50}
@@ -62,7 +63,7 @@ Public Class Dialogs
             Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If text IsNot Nothing Then
                 Texts.Add(text.GetValue(f))
-                f.DialogResult = Answer
+                f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
             ElseIf FileName IsNot Nothing AndAlso f.AcceptButton IsNot Nothing Then
                 Controls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
                 CType(f.AcceptButton, Button).PerformClick()
@@ -90,6 +91,15 @@ Module Harness
         form.Show()
         Application.DoEvents()
         Return form
+    End Function
+
+    ''' <summary>A MEM line for the stand-in: 8 KB of FF with hex patches (address, hex, ...).</summary>
+    Public Function Memory(ParamArray patches As Object()) As String
+        Dim m As New Text.StringBuilder(New String("F"c, 16384))
+        For i = 0 To patches.Length - 1 Step 2
+            m.Remove(patches(i) * 2, Len(patches(i + 1))).Insert(patches(i) * 2, patches(i + 1))
+        Next
+        Return "MEM:" & m.ToString()
     End Function
 
     ''' <summary>A private field of Form1.</summary>
