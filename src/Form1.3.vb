@@ -208,7 +208,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub dgv_CellMouseEnter(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgv_CellMouseEnter(sender As Object, e As DataGridViewCellEventArgs) Handles ChannelGrid.CellMouseEnter
         Dim dgv As DataGridView
 
         If (Regex.IsMatch(txtDistributor.Text, "^データ作成ツール$")) Then

@@ -318,7 +318,7 @@ Partial Public Class Form1
         Model.ShowDialog()
     End Sub
 
-    Private Sub GridCellEnter1(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub GridCellEnter1(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ChannelGrid.CellEnter
         If ChannelGrid.Visible Then
             If sender.Columns(e.ColumnIndex).Name = "chNumber" OrElse
                 sender.Columns(e.ColumnIndex).Name = "uc" OrElse
@@ -332,7 +332,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub dgv_CellParsing(sender As Object, e As System.Windows.Forms.DataGridViewCellParsingEventArgs)
+    Private Sub dgv_CellParsing(sender As Object, e As System.Windows.Forms.DataGridViewCellParsingEventArgs) Handles ChannelGrid.CellParsing
         ' 一括変更のチェックが外されている場合は何もしない
         If chkAllch.Checked = False Then
             Exit Sub
@@ -352,7 +352,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub DataGridView1_EditingControlShowing(sender As Object, e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs)
+    Private Sub DataGridView1_EditingControlShowing(sender As Object, e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles ChannelGrid.EditingControlShowing
         Dim cbo As DataGridViewComboBoxEditingControl = TryCast(e.Control, DataGridViewComboBoxEditingControl)
 
         If cbo Is Nothing Then
