@@ -314,7 +314,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub HelpToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HelpToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem1.Click
         Model.ShowDialog()
     End Sub
 

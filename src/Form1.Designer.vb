@@ -21,6 +21,7 @@ Partial Class Form1
         Me.WriteALLDataToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.UsersManualToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HelpToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.TabCH = New System.Windows.Forms.TabPage()
         Me.lblPresetOnOff = New System.Windows.Forms.Label()
         Me.txtMOT = New System.Windows.Forms.TextBox()
@@ -161,7 +162,7 @@ Partial Class Form1
         '
         'HelpToolStripMenuItem
         '
-        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UsersManualToolStripMenuItem})
+        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UsersManualToolStripMenuItem, Me.HelpToolStripMenuItem1})
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
         Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(48, 20)
         Me.HelpToolStripMenuItem.Text = "ヘルプ"
@@ -171,6 +172,12 @@ Partial Class Form1
         Me.UsersManualToolStripMenuItem.Name = "UsersManualToolStripMenuItem"
         Me.UsersManualToolStripMenuItem.Size = New System.Drawing.Size(213, 22)
         Me.UsersManualToolStripMenuItem.Text = "DJ-DPX1本体の取扱説明書"
+        '
+        'HelpToolStripMenuItem1
+        '
+        Me.HelpToolStripMenuItem1.Name = "HelpToolStripMenuItem1"
+        Me.HelpToolStripMenuItem1.Size = New System.Drawing.Size(213, 22)
+        Me.HelpToolStripMenuItem1.Text = "Select Model"
         '
         'TabCH
         '

@@ -54,6 +54,7 @@ Partial Public Class Form1
     Friend WithEvents lblPresetOnOff As System.Windows.Forms.Label
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents UsersManualToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents Dpx2Radio As System.Windows.Forms.RadioButton
     Friend WithEvents rdoDPX1 As System.Windows.Forms.RadioButton

@@ -1,0 +1,29 @@
+Public Class HelpTests
+
+    <Fact>
+    Public Sub SelectModelDialog()
+        Dim clicks = 0
+        Dim openAfterEmptyOk, modelAfterEmptyOk As Object
+        strModel = "before"
+        Using form = OpenForm(), dialogs As New Dialogs
+            dialogs.OnOther = Sub(f)
+                                  Dim dialog = CType(f, Model)
+                                  clicks += 1
+                                  If clicks = 1 Then
+                                      dialog.btWrite.PerformClick()
+                                      openAfterEmptyOk = dialog.Visible
+                                      modelAfterEmptyOk = strModel
+                                  Else
+                                      dialog.rdoModelS70.Checked = True
+                                      dialog.btWrite.PerformClick()
+                                  End If
+                              End Sub
+            form.HelpToolStripMenuItem1.PerformClick()
+        End Using
+        Assert.True(openAfterEmptyOk)
+        Assert.Equal("before", modelAfterEmptyOk)
+        Assert.Equal(2, clicks)
+        Assert.Equal("DJ-DPS70", strModel)
+    End Sub
+
+End Class
