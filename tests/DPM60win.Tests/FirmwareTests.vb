@@ -94,4 +94,19 @@ Public Class FirmwareTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LoaderAddressWidthsBlankImageAndBadRecords()
+        Dim cpu As New RX113_CPU
+        Dim file = IO.Path.GetTempFileName()
+        ' S1 (16-bit address 1234) and S2 (24-bit address 0F5678), each one byte.
+        IO.File.WriteAllLines(file, {"S1041234AB0A", "S2050F5678CD50"})
+        Assert.True(cpu.OpenBinFile(file))
+        Assert.Equal({&HAB, &HCD}, {cpu(&H1234), cpu(&HF5678)})
+        IO.File.WriteAllLines(file, {"S1041235EF", "S9030000FC"})
+        Assert.False(cpu.OpenBinFile(file))
+        Assert.Equal(&HFF, cpu(&H1234))
+        IO.File.WriteAllLines(file, {"S4041234AB0A"})
+        Assert.False(cpu.OpenBinFile(file))
+    End Sub
+
 End Class
