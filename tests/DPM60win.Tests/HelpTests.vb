@@ -3,7 +3,8 @@ Public Class HelpTests
     <Fact>
     Public Sub SelectModelDialog()
         Dim clicks = 0
-        Dim openAfterEmptyOk, modelAfterEmptyOk As Object
+        Dim openAfterEmptyOk As Boolean
+        Dim modelAfterEmptyOk As String = Nothing
         strModel = "before"
         Using form = OpenForm(), dialogs As New Dialogs
             dialogs.OnOther = Sub(f)
