@@ -5,7 +5,7 @@
 '   pairing)  CONNECTED:<address>  RESTARTS:<count>  MEM:<8 KB data memory as hex>
 '   CODE<aaaaa>:<one 2 KB block of code flash as hex> (blocks that are all FF are left out)
 '   REFUSE:<command start> (answers NG to such commands, as a radio that refuses them)
-' Usage: mono RadioStandIn.exe <state file> [<link>]; it prints the link's path when ready.
+' Usage: mono RadioStandIn.exe <state file>; it prints the link's path when ready.
 Imports System.Runtime.InteropServices
 Imports System.Text
 
@@ -54,15 +54,11 @@ Module RadioStandIn
         cfmakeraw(termios)
         tcsetattr(slave, 0, termios)
 
-        If args.Length > 1 Then
-            link = args(1)
-        Else
-            n = 0
-            Do While IO.File.Exists("/dev/ttyUSB" & n)
-                n += 1
-            Loop
-            link = "/dev/ttyUSB" & n
-        End If
+        n = 0
+        Do While IO.File.Exists("/dev/ttyUSB" & n)
+            n += 1
+        Loop
+        link = "/dev/ttyUSB" & n
         unlink(link)
         symlink(slaveName, link)
         Console.WriteLine(link)
