@@ -272,10 +272,10 @@ NORMAL_TARGET:
         setting_data = CInt("&H" & Mid(strSysAll, i * 2 + 1, 2)) '設定データ
         min_data = CInt("&H" & Mid(strMinAll, i * 2 + 1, 2))    'データ最小値。メニューコンボリストの場所=設定値-最小値から。
         item_count = cmbSettings(eeprom_order).Items.Count
-        ' A stored value beyond the list is replaced in strSysAll by the default from strSysAllX1,
+        ' A stored value outside the list is replaced in strSysAll by the default from strSysAllX1,
         ' so the next write sends the default too. Example: with min 01, 5 items and stored 07,
-        ' 7-1=6 is not below 5, so the default is used.
-        If item_count <= setting_data - min_data Then
+        ' 7-1=6 is not below 5, so the default is used; so is a stored 00, below the minimum.
+        If item_count <= setting_data - min_data OrElse setting_data < min_data Then
             Mid(strSysAll, i * 2 + 1, 2) = Mid(strSysAllX1, i * 2 + 1, 2)
             setting_data = CInt("&H" & Mid(strSysAll, i * 2 + 1, 2))
         End If

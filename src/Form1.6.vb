@@ -467,7 +467,7 @@ Partial Public Class Form1
             For i = 0 To 7
                 ' The first eight characters of the AL~WHO reply must equal the image bytes at
                 ' &HFFF00 to &HFFF07; i reaches 8 only when every one of them matched.
-                If cpu(&HFFF00 + i) <> Asc(Mid(strRx, i + 1, 1)) Then
+                If i >= Len(strRx) OrElse cpu(&HFFF00 + i) <> Asc(Mid(strRx, i + 1, 1)) Then
                     Exit For
                 End If
             Next
@@ -546,7 +546,8 @@ ERROR_EXIT:
                 End If
 
             Else
-                ' NG means Bluetooth is off on the radio, and "0" means no pairings.
+                ' NG means Bluetooth is off on the radio, "0" means no pairings, and a reply that is
+                ' not one digit is a failure.
                 If (strRx = "NG") Then
                     MsgBox("Bluetoothの設定をONにしてからボタンを押してください")
                     Exit Do
@@ -565,6 +566,9 @@ ERROR_EXIT:
 
                     Exit Do
 
+                Else
+                    MsgBox("ペアリング情報を取得できませんでした")
+                    Exit Do
                 End If
 
             End If

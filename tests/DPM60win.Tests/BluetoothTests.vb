@@ -21,10 +21,15 @@ Public Class BluetoothTests
                 SerialPortHelper.COMM = radio.Port
                 form.btReadPairing.PerformClick()
             End Using
+            ' Ten pairings give a two-digit count, which the read ends on as a failure.
+            Using radio As New Radio(Enumerable.Range(0, 10).Select(Function(n) "PAIR:" & HEADSET.Replace("B ", n & " ")).ToArray())
+                SerialPortHelper.COMM = radio.Port
+                form.btReadPairing.PerformClick()
+            End Using
             SerialPortHelper.COMM = "/dev/ttyUSB-none"
             form.btReadPairing.PerformClick()
             Assert.Equal({"ペアリングされた機器はありません", "Bluetoothの設定をONにしてからボタンを押してください",
-                          "ペアリング情報を取得できませんでした"}, dialogs.Texts)
+                          "ペアリング情報を取得できませんでした", "ペアリング情報を取得できませんでした"}, dialogs.Texts)
         End Using
     End Sub
 

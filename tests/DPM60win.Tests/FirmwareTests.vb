@@ -76,6 +76,13 @@ Public Class FirmwareTests
                 Assert.Equal({"MODEL NG"}, dialogs.Texts)
                 Assert.Equal(Pad(OLD_CODE), "CODEC0000:" & radio.State("CODEC0000"))
             End Using
+            ' A reply shorter than eight characters is a mismatch too, though it begins the image's name.
+            Using radio As New Radio("WHO:DJ-DPX2", Pad(OLD_CODE))
+                dialogs.Texts.Clear()
+                Flash(radio, MotFile("DJ-DPX2 "), dialogs).Dispose()
+                Assert.Equal({"MODEL NG"}, dialogs.Texts)
+                Assert.Equal(Pad(OLD_CODE), "CODEC0000:" & radio.State("CODEC0000"))
+            End Using
             Using radio As New Radio("WHO:DJ-OTHER")
                 dialogs.Texts.Clear()
                 Flash(radio, MotFile(New String(ChrW(&HFF), 8)), dialogs).Dispose()
