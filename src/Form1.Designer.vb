@@ -21,7 +21,7 @@ Partial Class Form1
         Me.WriteALLDataToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.UsersManualToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.HelpToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SelectModelToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.TabCH = New System.Windows.Forms.TabPage()
         Me.lblPresetOnOff = New System.Windows.Forms.Label()
         Me.txtMOT = New System.Windows.Forms.TextBox()
@@ -48,13 +48,13 @@ Partial Class Form1
         Me.lblCSM = New System.Windows.Forms.Label()
         Me.btCSMclear = New System.Windows.Forms.Button()
         Me.txtSER = New System.Windows.Forms.TextBox()
-        Me.CsmBox = New System.Windows.Forms.TextBox()
+        Me.txtCSM = New System.Windows.Forms.TextBox()
         Me.btnOpenMOT = New System.Windows.Forms.Button()
         Me.btnFlash = New System.Windows.Forms.Button()
         Me.txtFlash = New System.Windows.Forms.TextBox()
         Me.txtDistributor = New System.Windows.Forms.TextBox()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
-        Me.Dpx2Radio = New System.Windows.Forms.RadioButton()
+        Me.rdoDPX2 = New System.Windows.Forms.RadioButton()
         Me.rdoDPX1 = New System.Windows.Forms.RadioButton()
         Me.ChannelGrid = New DPM60_win.DataGridViewPlus()
         Me.chNumber = New System.Windows.Forms.DataGridViewComboBoxColumn()
@@ -162,7 +162,7 @@ Partial Class Form1
         '
         'HelpToolStripMenuItem
         '
-        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UsersManualToolStripMenuItem, Me.HelpToolStripMenuItem1})
+        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.UsersManualToolStripMenuItem, Me.SelectModelToolStripMenuItem})
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
         Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(48, 20)
         Me.HelpToolStripMenuItem.Text = "ヘルプ"
@@ -173,11 +173,11 @@ Partial Class Form1
         Me.UsersManualToolStripMenuItem.Size = New System.Drawing.Size(213, 22)
         Me.UsersManualToolStripMenuItem.Text = "DJ-DPX1本体の取扱説明書"
         '
-        'HelpToolStripMenuItem1
+        'SelectModelToolStripMenuItem
         '
-        Me.HelpToolStripMenuItem1.Name = "HelpToolStripMenuItem1"
-        Me.HelpToolStripMenuItem1.Size = New System.Drawing.Size(213, 22)
-        Me.HelpToolStripMenuItem1.Text = "Select Model"
+        Me.SelectModelToolStripMenuItem.Name = "SelectModelToolStripMenuItem"
+        Me.SelectModelToolStripMenuItem.Size = New System.Drawing.Size(213, 22)
+        Me.SelectModelToolStripMenuItem.Text = "Select Model"
         '
         'TabCH
         '
@@ -434,13 +434,13 @@ Partial Class Form1
         Me.txtSER.Size = New System.Drawing.Size(108, 26)
         Me.txtSER.TabIndex = 79
         '
-        'CsmBox
+        'txtCSM
         '
-        Me.CsmBox.Font = New System.Drawing.Font("MS UI Gothic", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.CsmBox.Location = New System.Drawing.Point(693, 0)
-        Me.CsmBox.Name = "CsmBox"
-        Me.CsmBox.Size = New System.Drawing.Size(110, 26)
-        Me.CsmBox.TabIndex = 78
+        Me.txtCSM.Font = New System.Drawing.Font("MS UI Gothic", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.txtCSM.Location = New System.Drawing.Point(693, 0)
+        Me.txtCSM.Name = "txtCSM"
+        Me.txtCSM.Size = New System.Drawing.Size(110, 26)
+        Me.txtCSM.TabIndex = 78
         '
         'btnOpenMOT
         '
@@ -480,7 +480,7 @@ Partial Class Form1
         '
         'GroupBox1
         '
-        Me.GroupBox1.Controls.Add(Me.Dpx2Radio)
+        Me.GroupBox1.Controls.Add(Me.rdoDPX2)
         Me.GroupBox1.Controls.Add(Me.rdoDPX1)
         Me.GroupBox1.Location = New System.Drawing.Point(1107, 327)
         Me.GroupBox1.Name = "GroupBox1"
@@ -488,17 +488,17 @@ Partial Class Form1
         Me.GroupBox1.TabIndex = 93
         Me.GroupBox1.TabStop = False
         '
-        'Dpx2Radio
+        'rdoDPX2
         '
-        Me.Dpx2Radio.AutoSize = True
-        Me.Dpx2Radio.Checked = True
-        Me.Dpx2Radio.Location = New System.Drawing.Point(13, 40)
-        Me.Dpx2Radio.Name = "Dpx2Radio"
-        Me.Dpx2Radio.Size = New System.Drawing.Size(51, 16)
-        Me.Dpx2Radio.TabIndex = 1
-        Me.Dpx2Radio.TabStop = True
-        Me.Dpx2Radio.Text = "DPX2"
-        Me.Dpx2Radio.UseVisualStyleBackColor = True
+        Me.rdoDPX2.AutoSize = True
+        Me.rdoDPX2.Checked = True
+        Me.rdoDPX2.Location = New System.Drawing.Point(13, 40)
+        Me.rdoDPX2.Name = "rdoDPX2"
+        Me.rdoDPX2.Size = New System.Drawing.Size(51, 16)
+        Me.rdoDPX2.TabIndex = 1
+        Me.rdoDPX2.TabStop = True
+        Me.rdoDPX2.Text = "DPX2"
+        Me.rdoDPX2.UseVisualStyleBackColor = True
         '
         'rdoDPX1
         '
@@ -577,7 +577,7 @@ Partial Class Form1
         Me.Controls.Add(Me.lblCSM)
         Me.Controls.Add(Me.btCSMclear)
         Me.Controls.Add(Me.txtSER)
-        Me.Controls.Add(Me.CsmBox)
+        Me.Controls.Add(Me.txtCSM)
         Me.Controls.Add(Me.txtDistributor2)
         Me.Controls.Add(Me.txt2)
         Me.Controls.Add(Me.bt00)

@@ -230,7 +230,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub rdoDPX2_CheckedChanged(sender As Object, e As EventArgs) Handles Dpx2Radio.CheckedChanged
+    Private Sub rdoDPX2_CheckedChanged(sender As Object, e As EventArgs) Handles rdoDPX2.CheckedChanged
         RefreshControls()
     End Sub
 

@@ -219,7 +219,7 @@ Partial Public Class Form1
                     ExpandHideSetmode()
 
                 ElseIf (System.Text.RegularExpressions.Regex.IsMatch(strData(0), "^CSM$")) Then
-                    CsmBox.Text = strData(1)
+                    txtCSM.Text = strData(1)
 
                 ElseIf (System.Text.RegularExpressions.Regex.IsMatch(strData(0), "^SER$")) Then
                     txtSER.Text = strData(1)
@@ -272,7 +272,7 @@ Partial Public Class Form1
         Next i
         ' Optional fields are saved only while their box is visible. Loading a file without them
         ' leaves the current text unchanged.
-        If CsmBox.Visible Then System.IO.File.AppendAllText(fileName, "CSM:" & CsmBox.Text & vbNewLine, enc)
+        If txtCSM.Visible Then System.IO.File.AppendAllText(fileName, "CSM:" & txtCSM.Text & vbNewLine, enc)
         If txtSER.Visible Then System.IO.File.AppendAllText(fileName, "SER:" & txtSER.Text & vbNewLine, enc)
         If txtVer.Visible Then System.IO.File.AppendAllText(fileName, "VER:" & txtVer.Text & vbNewLine, enc)
 
@@ -314,7 +314,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub HelpToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem1.Click
+    Private Sub SelectModelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectModelToolStripMenuItem.Click
         Model.ShowDialog()
     End Sub
 
@@ -407,7 +407,7 @@ Partial Public Class Form1
     End Function
 
     Private Sub btCSMclear_Click(sender As System.Object, e As System.EventArgs) Handles btCSMclear.Click
-        CsmBox.Text = ""
+        txtCSM.Text = ""
     End Sub
 
     Private Sub btSERclear_Click(sender As System.Object, e As System.EventArgs) Handles btSERclear.Click

@@ -193,7 +193,7 @@ Partial Public Class Form1
         lblSER.Visible = val
         lblVer.Visible = val
         lblReceiptNo.Visible = val
-        CsmBox.Visible = val
+        txtCSM.Visible = val
         txtSER.Visible = val
         txtVer.Visible = val
         txtReceiptNo.Visible = val

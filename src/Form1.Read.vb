@@ -226,7 +226,7 @@ Partial Public Class Form1
         ' empty or not, is retried. This exit skips the ERROR box.
         If i = 10 Then GoTo finish
 
-        If Dpx2Radio.Checked Then
+        If rdoDPX2.Checked Then
             s = SerialPortHelper.SioSendData("AL~DJ-DPX2 ", 100)
         Else
             s = SerialPortHelper.SioSendData("AL~DJ-DPX1 ", 100)
@@ -242,10 +242,10 @@ Partial Public Class Form1
 
         ' Each identity query is sent only when its box is shown. An empty reply aborts the whole
         ' read.
-        If CsmBox.Visible Then
+        If txtCSM.Visible Then
             s = SerialPortHelper.SioSendData("AL~CSM", 100)
             If String.IsNullOrEmpty(s) Then GoTo bad
-            CsmBox.Text = s
+            txtCSM.Text = s
         End If
         If txtSER.Visible Then
             s = SerialPortHelper.SioSendData("AL~SER", 100)

@@ -23,7 +23,7 @@ Partial Public Class Form1
             GoTo ERROR_TARGET
         End If
 
-        If Dpx2Radio.Checked Then
+        If rdoDPX2.Checked Then
             strRx = SerialPortHelper.SioSendData("AL~DJ-DPX2 ", 100)
         Else
             strRx = SerialPortHelper.SioSendData("AL~DJ-DPX1 ", 100)
@@ -35,14 +35,14 @@ Partial Public Class Form1
 
         ' A hidden or blank box leaves the radio's CSM untouched. Declining the prompt continues
         ' the write rather than aborting it.
-        If CsmBox.Visible Then
-            If CsmBox.Text <> "" Then
+        If txtCSM.Visible Then
+            If txtCSM.Text <> "" Then
                 strRx = SerialPortHelper.SioSendData("AL~CSM", 100)
                 If String.IsNullOrEmpty(strRx) Then
                     GoTo ERROR_TARGET
                 End If
 
-                If CsmBox.Text <> strRx Then
+                If txtCSM.Text <> strRx Then
                     btn1 = MessageBox.Show("[" & strRx & "]が書かれていますがCSMを上書きしますか？", _
                         "上書き確認", _
                         MessageBoxButtons.YesNo, _
@@ -50,7 +50,7 @@ Partial Public Class Form1
                         MessageBoxDefaultButton.Button2)
 
                     If btn1 = DialogResult.Yes Then
-                        strRx = SerialPortHelper.SioSendData("AL~CSM" & CsmBox.Text, 1000)
+                        strRx = SerialPortHelper.SioSendData("AL~CSM" & txtCSM.Text, 1000)
                         If strRx <> "OK" Then
                             GoTo ERROR_TARGET
                         End If

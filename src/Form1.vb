@@ -40,7 +40,7 @@ Partial Public Class Form1
     Friend WithEvents lblCSM As System.Windows.Forms.Label
     Friend WithEvents btCSMclear As System.Windows.Forms.Button
     Friend WithEvents txtSER As System.Windows.Forms.TextBox
-    Friend WithEvents CsmBox As System.Windows.Forms.TextBox
+    Friend WithEvents txtCSM As System.Windows.Forms.TextBox
     Friend WithEvents txtMOT As System.Windows.Forms.TextBox
     Friend WithEvents btnOpenMOT As System.Windows.Forms.Button
     Friend WithEvents btnFlash As System.Windows.Forms.Button
@@ -54,9 +54,9 @@ Partial Public Class Form1
     Friend WithEvents lblPresetOnOff As System.Windows.Forms.Label
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents UsersManualToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectModelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents Dpx2Radio As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoDPX2 As System.Windows.Forms.RadioButton
     Friend WithEvents rdoDPX1 As System.Windows.Forms.RadioButton
     Friend WithEvents btnListClear As System.Windows.Forms.Button
     Friend WithEvents btReadPairing As System.Windows.Forms.Button

@@ -19,7 +19,7 @@ Public Class HelpTests
                                       dialog.btWrite.PerformClick()
                                   End If
                               End Sub
-            form.HelpToolStripMenuItem1.PerformClick()
+            form.SelectModelToolStripMenuItem.PerformClick()
         End Using
         Assert.True(openAfterEmptyOk)
         Assert.Equal("before", modelAfterEmptyOk)

@@ -41,7 +41,7 @@ Public Class RadioTests
                 Assert.True(Check(form, item_name.BEEP).Checked)
                 Assert.Equal({"CH7", "005", "12345", "強化秘話02", "通常VOX動作"},
                              Enumerable.Range(0, 5).Select(Function(c) form.ChannelGrid(c, 2).Value))
-                Assert.Equal({"C-1", "S-2", "V-3"}, {form.CsmBox.Text, form.txtSER.Text, form.txtVer.Text})
+                Assert.Equal({"C-1", "S-2", "V-3"}, {form.txtCSM.Text, form.txtSER.Text, form.txtVer.Text})
                 Assert.True(form.btRead.Enabled)
             End Using
         End Using
@@ -103,7 +103,7 @@ Public Class RadioTests
         Using radio As New Radio("MODEL:DPX2", "CSM:OLD-C", "SER:OLD-S", "REFUSE:AL~F0040W")
             Using form = OpenForm("*富山"), dialogs As New Dialogs
                 form.cmbCom.SelectedItem = radio.Port
-                form.CsmBox.Text = "NEW-C"
+                form.txtCSM.Text = "NEW-C"
                 form.txtSER.Text = "NEW-S"
                 dialogs.Answers.Enqueue(DialogResult.Yes)
                 dialogs.Answers.Enqueue(DialogResult.No)

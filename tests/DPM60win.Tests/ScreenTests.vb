@@ -46,7 +46,7 @@ Public Class ScreenTests
             Setting(form, item_name.DIS_RESET).SelectedIndex = 1
             Check(form, item_name.BEEP).Checked = False
             form.ChannelGrid(0, 0).Value = "CH9"
-            form.CsmBox.Text = "富山"
+            form.txtCSM.Text = "富山"
             form.SaveToolStripMenuItem.PerformClick()
         End Using
         Assert.Contains("CSM:富山", IO.File.ReadAllLines(file, System.Text.Encoding.GetEncoding("shift_jis")))
@@ -60,7 +60,7 @@ Public Class ScreenTests
             Assert.True(Check(form, item_name.VOX).Checked)
             Assert.Equal("CH9", form.ChannelGrid(0, 0).Value)
             Assert.Equal("CH22", form.ChannelGrid(0, 1).Value)
-            Assert.Equal("富山", form.CsmBox.Text)
+            Assert.Equal("富山", form.txtCSM.Text)
 
             IO.File.WriteAllText(file, "SETTINGS:XYZ")
             form.OpenToolStripMenuItem.PerformClick()
@@ -76,7 +76,7 @@ Public Class ScreenTests
             form.rdoDPX1.Checked = True
             Assert.DoesNotContain(form.TabBluetooth, form.TabControl1.TabPages.Cast(Of TabPage))
             Assert.All(bluetooth, Sub(i) Assert.False(Setting(form, i).Visible))
-            form.Dpx2Radio.Checked = True
+            form.rdoDPX2.Checked = True
             Assert.Same(form.TabBluetooth, form.TabControl1.TabPages(2))
             Assert.All(bluetooth, Sub(i) Assert.True(Setting(form, i).Visible))
         End Using
