@@ -56,7 +56,7 @@ Partial Class Form1
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.rdoDPX2 = New System.Windows.Forms.RadioButton()
         Me.rdoDPX1 = New System.Windows.Forms.RadioButton()
-        Me.ChannelGrid = New DPM60_win.DataGridViewPlus()
+        Me.ChannelGrid = New System.Windows.Forms.DataGridView()
         Me.chNumber = New System.Windows.Forms.DataGridViewComboBoxColumn()
         Me.uc = New System.Windows.Forms.DataGridViewComboBoxColumn()
         Me.scrCode = New System.Windows.Forms.DataGridViewComboBoxColumn()

@@ -27,7 +27,7 @@ Partial Public Class Form1
     Friend WithEvents TabSettings As System.Windows.Forms.TabPage
     Friend WithEvents txt2 As System.Windows.Forms.TextBox
     Friend WithEvents TabBluetooth As System.Windows.Forms.TabPage
-    Friend WithEvents ChannelGrid As DataGridViewPlus
+    Friend WithEvents ChannelGrid As System.Windows.Forms.DataGridView
     Friend WithEvents chkAllch As System.Windows.Forms.CheckBox
     Friend WithEvents txtDistributor2 As System.Windows.Forms.TextBox
     Friend WithEvents btChkAll As System.Windows.Forms.Button
