@@ -1,9 +1,3 @@
-Imports System
-Imports System.IO
-Imports System.Threading
-Imports System.Text
-Imports System.ComponentModel
-
 Partial Public Class Form1
     Inherits Form
 
@@ -456,7 +450,7 @@ Partial Public Class Form1
 
             SerialPortHelper.SioClose()
             System.Threading.Thread.Sleep(100)
-            SerialPortHelper.BAUD_RATE = 115200
+            SerialPortHelper.BAUD_RATE = BaudRateNormal
             If SerialPortHelper.SioSendData("AL", 200) <> "OK" Then
             End If
         End If
@@ -493,7 +487,7 @@ Partial Public Class Form1
         ' checks above ended on.
         SerialPortHelper.SioClose()
         System.Threading.Thread.Sleep(100)
-        SerialPortHelper.BAUD_RATE = 115200
+        SerialPortHelper.BAUD_RATE = BaudRateNormal
 
 
         cpu.ROM_SIZE = 384
@@ -505,7 +499,7 @@ Partial Public Class Form1
         End If
 
 NORMAL_EXIT:
-        SerialPortHelper.BAUD_RATE = 115200
+        SerialPortHelper.BAUD_RATE = BaudRateNormal
         SerialPortHelper.SioClose()
         WriteProgress.Visible = False
         SetControl(True)
@@ -514,7 +508,7 @@ NORMAL_EXIT:
 ERROR_EXIT:
 
         MsgBox("ERROR")
-        SerialPortHelper.BAUD_RATE = 115200
+        SerialPortHelper.BAUD_RATE = BaudRateNormal
         SerialPortHelper.SioClose()
         WriteProgress.Visible = False
         SetControl(True)

@@ -315,14 +315,11 @@ Partial Public Class Form1
     End Sub
 
     Private Sub RefreshControls()
-        Dim cnt As Integer
         Dim ctrlCount As Integer
 
         If blEnableRefreshControl = False Then
             Exit Sub
         End If
-
-        cnt = ChannelGrid.RowCount
 
         ChannelGrid.Visible = False
         ' The grid is rebuilt only when it does not hold exactly 50 rows, so existing channel data

@@ -10,9 +10,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub InitSetmodeCombobox()
         Dim i As Integer
-        Const cb As Integer = 0
 
-        For i = cb To arSettingsLabel.GetLength(0) - 1
+        For i = 0 To arSettingsLabel.GetLength(0) - 1
             cmbSettings(i).BeginUpdate()
             cmbSettings(i).Items.Clear()
         Next
@@ -196,7 +195,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Function MakeChAdr(baseAdr As Int64, ch As Integer) As String
         Dim s As String
-        s = Hex(Val(baseAdr + (&H10 * ch)))
+        s = Hex(baseAdr + &H10 * ch)
         Do While s.Length < 4
             s = "0" & s
         Loop
@@ -214,7 +213,7 @@ Partial Public Class Form1
         ' are re-enabled at finish on every path.
         SetControl(False)
 
-        SerialPortHelper.BAUD_RATE = 115200
+        SerialPortHelper.BAUD_RATE = BaudRateNormal
         For i = 0 To 9
             s = SerialPortHelper.SioSendData("AL~LCDX ", 100)
             If String.IsNullOrEmpty(s) Then

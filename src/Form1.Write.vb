@@ -7,7 +7,7 @@ Partial Public Class Form1
         Dim btn1, btn2 As DialogResult
 
         SetControl(False)
-        SerialPortHelper.BAUD_RATE = 115200
+        SerialPortHelper.BAUD_RATE = BaudRateNormal
 
         ' Up to ten handshake attempts. An empty reply or any reply other than "OK" just retries.
         For j = 0 To 9
@@ -373,15 +373,13 @@ NORMAL_TARGET:
         Mid(strSysAll, i * 2 + 1, 2) = tmp
     End Sub
 
-    Private Sub MakeSettingsSub22(ByVal item_name_x As Integer, ByVal eeprom_order As Integer)
-        Dim i As Integer
+    Private Sub MakeSettingsSub22(ByVal eeprom_order As Integer, ByVal slot As Integer)
         Dim setting_data As Integer
         Dim tmp As String
-        i = GetOrder(item_name_x)
 
-        ' item_name_x is already the GetOrder result at both call sites. eeprom_order is a 2-byte
-        ' slot: 2 maps to characters 9-12 and 3 to characters 13-16, matching ExpandSettings.
-        setting_data = cmbSettings(item_name_x).SelectedIndex
+        ' eeprom_order is the GetOrder result, as in MakeSettingsSub. slot is a 2-byte slot: 2 maps
+        ' to characters 9-12 and 3 to characters 13-16, matching ExpandSettings.
+        setting_data = cmbSettings(eeprom_order).SelectedIndex
         tmp = Hex(setting_data)
         Do While Len(tmp) < 4
             tmp = "0" & tmp
@@ -389,7 +387,7 @@ NORMAL_TARGET:
         ' Puts the low byte first: index 0x01A3 becomes "01A3", then "A301". The index must stay
         ' at or below FFFF to fit four digits.
         tmp = Mid(tmp, 3, 2) & Mid(tmp, 1, 2)
-        Mid(strSys22, eeprom_order * 4 + 1, 4) = tmp
+        Mid(strSys22, slot * 4 + 1, 4) = tmp
     End Sub
 
     Private Sub ExpandCh(ByVal ch As Integer)
