@@ -312,7 +312,7 @@ Partial Public Class Form1
         Model.ShowDialog()
     End Sub
 
-    Private Sub GridCellEnter1(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ChannelGrid.CellEnter
+    Private Sub dgv_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ChannelGrid.CellEnter
         If ChannelGrid.Visible Then
             If sender.Columns(e.ColumnIndex).Name = "chNumber" OrElse
                 sender.Columns(e.ColumnIndex).Name = "uc" OrElse
@@ -346,7 +346,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub DataGridView1_EditingControlShowing(sender As Object, e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles ChannelGrid.EditingControlShowing
+    Private Sub dgv_EditingControlShowing(sender As Object, e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles ChannelGrid.EditingControlShowing
         Dim cbo As DataGridViewComboBoxEditingControl = TryCast(e.Control, DataGridViewComboBoxEditingControl)
 
         If cbo Is Nothing Then

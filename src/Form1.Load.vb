@@ -234,7 +234,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub PutControls()
-        Dim ctrlCount, ctrlCount2 As Integer
+        Dim ctrlCount, ctrlSlot As Integer
         Dim ctrlNumber As Integer
 
         ' Grid slots run 8 per row. The offsets 10, 18 and 29 skip slots so each group starts
@@ -250,19 +250,19 @@ Partial Public Class Form1
             If (ctrlCount < arSettingsLabel.GetLength(0)) Then
 
                 If (ctrlCount < 14) Then
-                    ctrlCount2 = ctrlCount
+                    ctrlSlot = ctrlCount
                     ' Numbering restarts with the second group, so index 14 is shown as "1.".
                     ctrlNumber = ctrlCount + 1
 
                 ElseIf (ctrlCount < 46) Then
-                    ctrlCount2 = ctrlCount + 10
+                    ctrlSlot = ctrlCount + 10
                     ctrlNumber = ctrlCount - 13
 
                 ElseIf (ctrlCount < 51) Then
-                    ctrlCount2 = ctrlCount + 18
+                    ctrlSlot = ctrlCount + 18
 
                 Else
-                    ctrlCount2 = ctrlCount + 29
+                    ctrlSlot = ctrlCount + 29
 
                 End If
 
@@ -270,7 +270,7 @@ Partial Public Class Form1
                     .Font = New Font("ＭＳ ゴシック", 9, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
                     .Text = ctrlNumber & "." & arSettingsLabel(ctrlCount, 1)
                     .Size = New Size(120, 20)
-                    .Location = New Point(20 + (.Size.Width + 10) * (ctrlCount2 Mod 8), 15 + (ctrlCount2 \ 8) * 50)
+                    .Location = New Point(20 + (.Size.Width + 10) * (ctrlSlot Mod 8), 15 + (ctrlSlot \ 8) * 50)
                     .TabStop = False
                     .Checked = True
                 End With
@@ -279,7 +279,7 @@ Partial Public Class Form1
                     .Font = New Font("ＭＳ ゴシック", 9, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
                     .Text = arSettingsLabel(ctrlCount, 1)
                     .Size = New Size(120, 20)
-                    .Location = New Point(20 + (.Size.Width + 10) * (ctrlCount2 Mod 8), 15 + (ctrlCount2 \ 8) * 50)
+                    .Location = New Point(20 + (.Size.Width + 10) * (ctrlSlot Mod 8), 15 + (ctrlSlot \ 8) * 50)
                     .TabStop = False
                 End With
 
@@ -287,7 +287,7 @@ Partial Public Class Form1
                     .Font = New Font("ＭＳ ゴシック", 9, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
                     .Size = New Size(120, 20)
                     .Text = ""
-                    .Location = New Point(20 + (.Size.Width + 10) * (ctrlCount2 Mod 8), 35 + (ctrlCount2 \ 8) * 50)
+                    .Location = New Point(20 + (.Size.Width + 10) * (ctrlSlot Mod 8), 35 + (ctrlSlot \ 8) * 50)
                     .TabStop = False
                     .DropDownStyle = ComboBoxStyle.DropDownList
 
