@@ -6,6 +6,8 @@ Partial Public Class Form1
         Dim i As Integer
 
         'load out data
+        ' A record opened from a file may be shorter than its fields; the default supplies the rest.
+        strPreset(ch) &= Mid(arPresetDef(ch), Len(strPreset(ch)) + 1)
         Mid(strPreset(ch), 1, 2) = "A6"
 
         If ch = 0 Then

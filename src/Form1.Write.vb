@@ -286,6 +286,9 @@ NORMAL_TARGET:
         Dim i As Integer
 
         strMinAll = strMinAllX1
+        ' As in MakeCh, the defaults supply whatever a record opened from a file lacks.
+        strSysAll &= Mid(strSysAllX1, Len(strSysAll) + 1)
+        strSys22 &= Mid(strSys22X1, Len(strSys22) + 1)
         MakeSettingsSub22(GetOrder(11), 2)
         MakeSettingsSub22(GetOrder(12), 3)
 

@@ -65,6 +65,13 @@ Public Class ScreenTests
             IO.File.WriteAllText(file, "SETTINGS:XYZ")
             form.OpenToolStripMenuItem.PerformClick()
             Assert.Single(dialogs.Texts)
+
+            IO.File.WriteAllText(file, "CH04:A6ZZ")
+            form.OpenToolStripMenuItem.PerformClick()
+            IO.File.Delete(file) ' else the save dialog asks before replacing it
+            form.SaveToolStripMenuItem.PerformClick()
+            Assert.Equal(2, dialogs.Texts.Count)
+            Assert.Equal("END:", IO.File.ReadAllLines(file).Last())
         End Using
         IO.File.Delete(file)
     End Sub
